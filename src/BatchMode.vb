@@ -1,0 +1,3 @@
+Public Class BatchMode
+
+End Class

@@ -120,7 +120,7 @@ Public Class Log
     Private Sub Log_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
         Try
             Me.ResizeRedraw = True
-            If Val(My.Computer.Info.OSVersion.Substring(0, 1)) >= 6 Then
+            If Environment.OSVersion.Platform = PlatformID.Win32NT AndAlso Val(My.Computer.Info.OSVersion.Substring(0, 1)) >= 6 Then
                 SetWindowTheme(ListView1.Handle, "explorer", Nothing)
                 ' wParam is the mask and lParam the value, so only the double-buffer bit is
                 ' changed and other extended styles stay as they are.

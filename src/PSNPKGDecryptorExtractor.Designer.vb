@@ -27,6 +27,10 @@ Partial Class PSNPKGDecryptorExtractor
         Me.CheckBox_Retail = New System.Windows.Forms.CheckBox()
         Me.CheckBox_CheckForUpdates = New System.Windows.Forms.CheckBox()
         Me.TextBox_Results = New System.Windows.Forms.TextBox()
+        Me.Button_FixISO = New System.Windows.Forms.Button()
+        Me.Button_VerifyISO = New System.Windows.Forms.Button()
+        Me.Button_Log = New System.Windows.Forms.Button()
+        Me.Button_Readme = New System.Windows.Forms.Button()
         Me.SuspendLayout()
         '
         'ComboBox_Extract
@@ -73,6 +77,42 @@ Partial Class PSNPKGDecryptorExtractor
         Me.CheckBox_CheckForUpdates.Text = "Check for updates"
         Me.CheckBox_CheckForUpdates.UseVisualStyleBackColor = True
         '
+        'Button_FixISO
+        '
+        Me.Button_FixISO.Location = New System.Drawing.Point(12, 68)
+        Me.Button_FixISO.Name = "Button_FixISO"
+        Me.Button_FixISO.Size = New System.Drawing.Size(75, 23)
+        Me.Button_FixISO.TabIndex = 8
+        Me.Button_FixISO.Text = "Fix ISO"
+        Me.Button_FixISO.UseVisualStyleBackColor = True
+        '
+        'Button_VerifyISO
+        '
+        Me.Button_VerifyISO.Location = New System.Drawing.Point(93, 68)
+        Me.Button_VerifyISO.Name = "Button_VerifyISO"
+        Me.Button_VerifyISO.Size = New System.Drawing.Size(75, 23)
+        Me.Button_VerifyISO.TabIndex = 9
+        Me.Button_VerifyISO.Text = "Verify ISO"
+        Me.Button_VerifyISO.UseVisualStyleBackColor = True
+        '
+        'Button_Log
+        '
+        Me.Button_Log.Location = New System.Drawing.Point(346, 68)
+        Me.Button_Log.Name = "Button_Log"
+        Me.Button_Log.Size = New System.Drawing.Size(75, 23)
+        Me.Button_Log.TabIndex = 10
+        Me.Button_Log.Text = "Log"
+        Me.Button_Log.UseVisualStyleBackColor = True
+        '
+        'Button_Readme
+        '
+        Me.Button_Readme.Location = New System.Drawing.Point(427, 68)
+        Me.Button_Readme.Name = "Button_Readme"
+        Me.Button_Readme.Size = New System.Drawing.Size(75, 23)
+        Me.Button_Readme.TabIndex = 11
+        Me.Button_Readme.Text = "Readme"
+        Me.Button_Readme.UseVisualStyleBackColor = True
+        '
         'TextBox_Results
         '
         Me.TextBox_Results.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
@@ -93,6 +133,10 @@ Partial Class PSNPKGDecryptorExtractor
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(514, 289)
         Me.Controls.Add(Me.TextBox_Results)
+        Me.Controls.Add(Me.Button_Readme)
+        Me.Controls.Add(Me.Button_Log)
+        Me.Controls.Add(Me.Button_VerifyISO)
+        Me.Controls.Add(Me.Button_FixISO)
         Me.Controls.Add(Me.CheckBox_CheckForUpdates)
         Me.Controls.Add(Me.CheckBox_Retail)
         Me.Controls.Add(Me.ComboBox_PKGType)
@@ -110,4 +154,8 @@ Partial Class PSNPKGDecryptorExtractor
     Friend WithEvents CheckBox_Retail As System.Windows.Forms.CheckBox
     Friend WithEvents CheckBox_CheckForUpdates As System.Windows.Forms.CheckBox
     Friend WithEvents TextBox_Results As System.Windows.Forms.TextBox
+    Friend WithEvents Button_FixISO As System.Windows.Forms.Button
+    Friend WithEvents Button_VerifyISO As System.Windows.Forms.Button
+    Friend WithEvents Button_Log As System.Windows.Forms.Button
+    Friend WithEvents Button_Readme As System.Windows.Forms.Button
 End Class

@@ -26,6 +26,13 @@ Public Class PSNPKGDecryptorExtractor
     Public IsPS3 As Boolean = False
     Public ISPSPEBOOTIMAGE As Boolean = False
 
+    Private WithEvents ISOFixer As New FixBadISO
+    ''' <summary>
+    ''' The last message AddResult wrote: a job's outcome.
+    ''' </summary>
+    Private LastResult As String = ""
+    Private LastPercentage As String = ""
+
     Private Sub PSNPKGDecryptorExtractor_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim IniPath As String = My.Application.Info.DirectoryPath & EnvSep.Chr & "PSNPKGDecryptor&Extractor.ini"
         If Not IO.File.Exists(IniPath) Then Return
@@ -54,6 +61,126 @@ Public Class PSNPKGDecryptorExtractor
         Catch ex As Exception
             MsgBox("Couldn't load the config file!" & vbNewLine & ex.Message, MsgBoxStyle.Exclamation, "Error!")
         End Try
+    End Sub
+
+    Protected Overrides Function ProcessCmdKey(ByRef msg As System.Windows.Forms.Message, _
+                                               ByVal keyData As System.Windows.Forms.Keys) As Boolean
+        If keyData = Keys.F1 Then Config.ShowDialog()
+        Return MyBase.ProcessCmdKey(msg, keyData)
+    End Function
+
+    ''' <summary>
+    ''' Writes a message into the results and, with the time, into the log.
+    ''' </summary>
+    Private Sub AddResult(ByVal Message As String)
+        TextLog.AppendLine("[" & Date.Now.ToLongTimeString & "] " & Message)
+        TextBox_Results.AppendText(Message & vbNewLine)
+        LastResult = Message
+    End Sub
+
+    ''' <summary>
+    ''' Shows the outcome of a job that wrote files, and the folder they went to.
+    ''' </summary>
+    Private Sub ShowDone(ByVal Message As String, ByVal Folder As String)
+        DoneMsgDirPath = Folder
+        Using DoneMsg As New Done
+            DoneMsg.LinkLabel_Msg.Text = Message
+            DoneMsg.ShowDialog()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The chosen file's path, or "" when the dialog is cancelled.
+    ''' </summary>
+    Private Function AskFile(ByVal Filter As String) As String
+        Using Dialog As New OpenFileDialog
+            Dialog.Filter = Filter
+            If Dialog.ShowDialog = DialogResult.OK Then Return Dialog.FileName
+        End Using
+        Return ""
+    End Function
+
+    Private Sub ComboBox_Extract_SelectionChangeCommitted(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox_Extract.SelectionChangeCommitted
+        IS_ExtractnDecryptnMOVE = ComboBox_Extract.SelectedIndex = 2
+        If IS_ExtractnDecryptnMOVE Then PSPDialog.ShowDialog()
+    End Sub
+
+    Private Sub Button_Log_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Log.Click
+        Using LogDialog As New Log
+            For Each Line As String In TextLog.ToString.Split(New Char() {ControlChars.Cr, ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries)
+                LogDialog.ListView1.Items.Add(Line)
+            Next
+            LogDialog.ShowDialog()
+        End Using
+    End Sub
+
+    Private Sub Button_Readme_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Readme.Click
+        Using ReadmeDialog As New Readme
+            ReadmeDialog.TextBox_Readme.Text = If(Environment.OSVersion.Platform = PlatformID.Win32NT, My.Resources.readme, My.Resources.readme_linux)
+            ReadmeDialog.ShowDialog()
+        End Using
+    End Sub
+
+    Private Sub Button_FixISO_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_FixISO.Click
+        Dim FileName As String = AskFile("PSP ISO (*.iso)|*.iso")
+        If FileName <> "" Then ShowDone(FixISO(FileName), IO.Path.GetDirectoryName(FileName))
+    End Sub
+
+    ''' <summary>
+    ''' Writes &lt;name&gt;_fix.iso beside a known bad dump and returns the outcome.
+    ''' </summary>
+    Friend Function FixISO(ByVal FileName As String) As String
+        TextBox_Results.Clear()
+        LastResult = ""
+        LastPercentage = ""
+        ' FixISOs says nothing of a file that matches none of its names.
+        If ISOFixer.FixISOs(FileName) = 0 AndAlso LastResult = "" Then
+            AddResult("This ISO is not one of the known bad dumps, nothing to fix!")
+        End If
+        Return LastResult
+    End Function
+
+    ''' <summary>
+    ''' Fires for every block copied: only a new percentage is shown, and then the window gets to
+    ''' paint and answer.
+    ''' </summary>
+    Private Sub ISOFixer_ReportProgressFixISO(ByVal Value As String, ByVal Percentage As String) Handles ISOFixer.ReportProgressFixISO
+        If Percentage = "" Then
+            AddResult(Value)
+        ElseIf Percentage <> LastPercentage Then
+            LastPercentage = Percentage
+            AddResult(Value & " " & Percentage)
+            Application.DoEvents()
+        End If
+    End Sub
+
+    Private Sub Button_VerifyISO_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_VerifyISO.Click
+        Dim FileName As String = AskFile("PSP ISO (*.iso)|*.iso|All files (*.*)|*.*")
+        If FileName <> "" Then VerifyISO(FileName)
+    End Sub
+
+    ''' <summary>
+    ''' Compares a PSP ISO's size with the size its header gives.
+    ''' </summary>
+    Friend Sub VerifyISO(ByVal FileName As String)
+        TextBox_Results.Clear()
+        Dim IsISO As String = PSPISO.IsPSPISO(FileName)
+        If IsISO <> "ISO" Then
+            AddResult(IsISO)
+            Return
+        End If
+
+        Dim ISO As New ISO_Size_Verifier.Iso(FileName)
+        For Each Line As String In ISO.ToString.Split(New String() {Environment.NewLine}, StringSplitOptions.RemoveEmptyEntries)
+            AddResult(Line)
+        Next
+        If ISO.Filesize = ISO.CalculatedFilesize Then
+            AddResult("Correct dump")
+        ElseIf ISO.Filesize < ISO.CalculatedFilesize Then
+            AddResult("Under dump")
+        Else
+            AddResult("Over dump")
+        End If
     End Sub
 
 End Class

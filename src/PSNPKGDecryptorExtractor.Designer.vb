@@ -22,6 +22,10 @@ Partial Class PSNPKGDecryptorExtractor
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.TextBox_URL = New System.Windows.Forms.TextBox()
+        Me.Button_GetInfo = New System.Windows.Forms.Button()
+        Me.Button_Download = New System.Windows.Forms.Button()
+        Me.Button_Cancel = New System.Windows.Forms.Button()
         Me.ComboBox_Extract = New System.Windows.Forms.ComboBox()
         Me.ComboBox_PKGType = New System.Windows.Forms.ComboBox()
         Me.CheckBox_Retail = New System.Windows.Forms.CheckBox()
@@ -32,6 +36,40 @@ Partial Class PSNPKGDecryptorExtractor
         Me.Button_Log = New System.Windows.Forms.Button()
         Me.Button_Readme = New System.Windows.Forms.Button()
         Me.SuspendLayout()
+        '
+        'TextBox_URL
+        '
+        Me.TextBox_URL.Location = New System.Drawing.Point(12, 14)
+        Me.TextBox_URL.Name = "TextBox_URL"
+        Me.TextBox_URL.Size = New System.Drawing.Size(247, 20)
+        Me.TextBox_URL.TabIndex = 0
+        '
+        'Button_GetInfo
+        '
+        Me.Button_GetInfo.Location = New System.Drawing.Point(265, 12)
+        Me.Button_GetInfo.Name = "Button_GetInfo"
+        Me.Button_GetInfo.Size = New System.Drawing.Size(75, 23)
+        Me.Button_GetInfo.TabIndex = 1
+        Me.Button_GetInfo.Text = "Info"
+        Me.Button_GetInfo.UseVisualStyleBackColor = True
+        '
+        'Button_Download
+        '
+        Me.Button_Download.Location = New System.Drawing.Point(346, 12)
+        Me.Button_Download.Name = "Button_Download"
+        Me.Button_Download.Size = New System.Drawing.Size(75, 23)
+        Me.Button_Download.TabIndex = 2
+        Me.Button_Download.Text = "Download"
+        Me.Button_Download.UseVisualStyleBackColor = True
+        '
+        'Button_Cancel
+        '
+        Me.Button_Cancel.Location = New System.Drawing.Point(427, 12)
+        Me.Button_Cancel.Name = "Button_Cancel"
+        Me.Button_Cancel.Size = New System.Drawing.Size(75, 23)
+        Me.Button_Cancel.TabIndex = 3
+        Me.Button_Cancel.Text = "Cancel"
+        Me.Button_Cancel.UseVisualStyleBackColor = True
         '
         'ComboBox_Extract
         '
@@ -141,6 +179,10 @@ Partial Class PSNPKGDecryptorExtractor
         Me.Controls.Add(Me.CheckBox_Retail)
         Me.Controls.Add(Me.ComboBox_PKGType)
         Me.Controls.Add(Me.ComboBox_Extract)
+        Me.Controls.Add(Me.Button_Cancel)
+        Me.Controls.Add(Me.Button_Download)
+        Me.Controls.Add(Me.Button_GetInfo)
+        Me.Controls.Add(Me.TextBox_URL)
         Me.MinimumSize = New System.Drawing.Size(530, 328)
         Me.Name = "PSNPKGDecryptorExtractor"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
@@ -149,6 +191,10 @@ Partial Class PSNPKGDecryptorExtractor
         Me.PerformLayout()
 
     End Sub
+    Friend WithEvents TextBox_URL As System.Windows.Forms.TextBox
+    Friend WithEvents Button_GetInfo As System.Windows.Forms.Button
+    Friend WithEvents Button_Download As System.Windows.Forms.Button
+    Friend WithEvents Button_Cancel As System.Windows.Forms.Button
     Friend WithEvents ComboBox_Extract As System.Windows.Forms.ComboBox
     Friend WithEvents ComboBox_PKGType As System.Windows.Forms.ComboBox
     Friend WithEvents CheckBox_Retail As System.Windows.Forms.CheckBox

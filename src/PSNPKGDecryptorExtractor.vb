@@ -27,6 +27,10 @@ Public Class PSNPKGDecryptorExtractor
     Public ISPSPEBOOTIMAGE As Boolean = False
 
     Private WithEvents ISOFixer As New FixBadISO
+    Private WithEvents DDownloader As PKGDownloader
+    Private DownloadFolder As String = ""
+    Private DownloadPath As String = ""
+    Private DownloadEnded As Boolean = False
     ''' <summary>
     ''' The last message AddResult wrote: a job's outcome.
     ''' </summary>
@@ -181,6 +185,91 @@ Public Class PSNPKGDecryptorExtractor
         Else
             AddResult("Over dump")
         End If
+    End Sub
+
+    Private Sub Button_GetInfo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_GetInfo.Click
+        Using Popup As New IMAGES
+            If GetPKGInfo(TextBox_URL.Text, Popup) Then Popup.ShowDialog()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Reads the package's header, images and PARAM.SFO into the results, PBP and the popup's labels.
+    ''' False when the URL gives no PKG.
+    ''' </summary>
+    Friend Function GetPKGInfo(ByVal URL As String, ByVal Popup As IMAGES) As Boolean
+        Dim PKG As New PKGDownloader
+        PKG.GetFileInfo(URL)
+        ' Clears what a download's UpdateText handler may have shown meanwhile.
+        TextBox_Results.Clear()
+        If PKG.IsError Then
+            AddResult(PKG.ErrorInfo)
+            Return False
+        End If
+        AddResult("PKGType = " & PKG.PackageType & " ~ " & PKG.ContentID & " ~ " & PKG.SizeString)
+
+        IsPS3 = PKG.PackageType <> "Retail PSX-PSP"
+        ComboBox_PKGType.SelectedIndex = If(IsPS3, 0, 1)
+        CheckBox_Retail.Checked = PKG.PackageType.StartsWith("Retail")
+        PBP.IMAGES.ICON0 = PKG.GetImage(PKGDownloader.Images.ICON0)
+        PBP.IMAGES.PIC0 = If(PKG.GetImage(PKGDownloader.Images.PIC0), PKG.GetImage(PKGDownloader.Images.PIC1))
+        ' The content ID's characters 8 to 16, e.g. "NPUB30001" of "UP0001-NPUB30001_00-...".
+        Decryptions.PKGInfos.GAMEID = PKG.ContentID.Substring(7, 9)
+
+        Dim SFO As New SFOReaderSharp.SFOReader(PKG.GetSFO)
+        PBP.SFO.TITLE_ID = SFO.GetTitle_ID
+        Popup.Label_Title.Text = "Title : " & SFO.GetTitle
+        Popup.Label_TitleID.Text = "Title ID : " & SFO.GetTitle_ID
+        Popup.Label_Category.Text = "Category : " & SFO.GetCategory
+        Popup.Label_Plevel.Text = "Parental Level : " & SFO.GetParental_Level
+        Return True
+    End Function
+
+    Private Sub Button_Download_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Download.Click
+        DownloadFolder = DLLocation
+        If Not UseDLLocation Then
+            Using Dialog As New FolderBrowserDialog
+                If Dialog.ShowDialog <> DialogResult.OK Then Return
+                DownloadFolder = Dialog.SelectedPath
+            End Using
+        End If
+
+        TextBox_Results.Clear()
+        DownloadEnded = False
+        DownloadPath = DownloadFolder & EnvSep.Chr & Uri.UnescapeDataString(IO.Path.GetFileName(TextBox_URL.Text.Split("?"c)(0)))
+        DDownloader = New PKGDownloader
+        DDownloader.DownloadFile(TextBox_URL.Text, DownloadPath)
+        ' A wrong URL or a file that is no PKG stops before the download, and Finished never fires.
+        If DDownloader.IsError AndAlso Not DownloadEnded Then DDownloader_Finished()
+    End Sub
+
+    ''' <summary>
+    ''' Fires when the download completes or is cancelled, which can be after DownloadFile returns.
+    ''' </summary>
+    Private Sub DDownloader_Finished() Handles DDownloader.Finished
+        DownloadEnded = True
+        TextBox_Results.Clear()
+        AddResult(If(DDownloader.IsError, DDownloader.ErrorInfo, "Download Complete."))
+
+        Dim FileName As String = IO.Path.GetFileName(DownloadPath)
+        If Not DDownloader.IsError AndAlso AlwaysAksToRename AndAlso FileName.Length > NameExceed Then
+            If MsgBox("Rename " & FileName & " to its Content-ID?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Rename") = MsgBoxResult.Yes Then
+                My.Computer.FileSystem.RenameFile(DownloadPath, DDownloader.ContentID & ".pkg")
+                AddResult("Renamed to " & DDownloader.ContentID & ".pkg")
+            End If
+        End If
+        ShowDone(LastResult, DownloadFolder)
+    End Sub
+
+    ''' <summary>
+    ''' Messages come many times a second while downloading: each replaces the one before.
+    ''' </summary>
+    Private Sub DDownloader_UpdateText(ByVal str As String) Handles DDownloader.UpdateText
+        TextBox_Results.Text = str
+    End Sub
+
+    Private Sub Button_Cancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Cancel.Click
+        If DDownloader IsNot Nothing Then DDownloader.Cancel()
     End Sub
 
 End Class

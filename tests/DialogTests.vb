@@ -1,11 +1,12 @@
 Public Class DialogTests
 
     <Fact>
-    Public Sub Log_SetColors_ColoursErrorsRed_AndCorrectDumpsGreen()
+    Public Sub Log_Load_SetColors_ColoursErrorsRed_AndCorrectDumpsGreen()
         Using LogDialog As New Log
             LogDialog.ListView1.Items.Add("[10:00:00] Error: Incorrect file size: 4096 bytes.")
             LogDialog.ListView1.Items.Add("[10:00:01] Correct dump")
-            LogDialog.SetColors(True)
+            ' Load colours the lines, as the Log button shows them.
+            LogDialog.Show()
             Assert.Equal(Drawing.Color.Red, LogDialog.ListView1.Items(0).ForeColor)
             Assert.Equal(Drawing.Color.Green, LogDialog.ListView1.Items(1).ForeColor)
         End Using

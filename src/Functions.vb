@@ -453,6 +453,7 @@ Public Class Functions
                     End If
                     matchIndex += 1
                 Else
+                    i -= matchIndex
                     matchIndex = 0
                 End If
             Next
@@ -475,8 +476,8 @@ Public Class Functions
     Private Shared exitwhile As Boolean = False
     Private Shared buffersize As Integer = 4194304
     ''' <summary>
-    ''' Searches from Position in 4 MiB chunks. On a match it returns FindByte's index within the
-    ''' buffer that held it. If no chunk matches it returns -1.
+    ''' Searches from Position in 4 MiB chunks. On a match it returns the match's offset from the
+    ''' start of the file. If no chunk matches it returns -1.
     ''' </summary>
     Public Shared Function ReadAndProcessLargeFile(ByVal theFilename As String, ByVal findbytes() As Byte, Optional ByVal Position As Long = 0) As Long
         ' FileShare.ReadWrite lets the file be searched while another process has it open for
@@ -488,7 +489,7 @@ Public Class Functions
             ' Position is an absolute offset from the start of the file.
             fs.Seek(Position, SeekOrigin.Begin)
             Dim bytesRead As Integer = (fs.Read(byteBuffer, 0, buffersize))
-            Dim totalOffset As Long = 0
+            Dim totalOffset As Long = Position
 
             Do While bytesRead > 0
                 result = (ProcessChunk(byteBuffer, totalOffset, findbytes))
@@ -501,9 +502,10 @@ Public Class Functions
         Return -1
     End Function
 
-    Private Shared Function ProcessChunk(ByVal buffer() As Byte, ByVal bytesRead As Integer, ByVal findbytes() As Byte) As Long
+    Private Shared Function ProcessChunk(ByVal buffer() As Byte, ByVal totalOffset As Long, ByVal findbytes() As Byte) As Long
 
-        Return (FindByte(buffer, findbytes, bytesRead))
+        Dim index As Long = FindByte(buffer, findbytes, totalOffset)
+        Return If(index = -1, -1, totalOffset + index)
 
     End Function
 
@@ -528,7 +530,7 @@ Public Class Functions
                 exitwhile = True
                 Return index
             Else
-                index = Array.IndexOf(src, findvalue(0), (index + matchCounter))
+                index = Array.IndexOf(src, findvalue(0), (index + 1))
             End If
         Loop
 

@@ -57,6 +57,7 @@ Public Class Config
     Private Sub checkBoxDownloadPKGLocation_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles checkBoxDownloadPKGLocation.CheckedChanged
         textBoxDownloadPKGLocation.Enabled = checkBoxDownloadPKGLocation.Checked
         buttonOpen.Enabled = checkBoxDownloadPKGLocation.Checked
+        If Not checkBoxDownloadPKGLocation.Checked Then Button_OK.Enabled = True
     End Sub
 
     Private Sub Config_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load

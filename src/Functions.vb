@@ -44,7 +44,7 @@ Public Class Functions
 
         If img IsNot Nothing Then
 
-            If imageTobyteArray(img).Length > 0 Then
+            If imageTobyteArray(img)?.Length > 0 Then
                 Return False
             Else
                 Return True
@@ -492,7 +492,7 @@ Public Class Functions
             Dim totalOffset As Long = Position
 
             Do While bytesRead > 0
-                result = (ProcessChunk(byteBuffer, totalOffset, findbytes))
+                result = (ProcessChunk(byteBuffer, bytesRead, totalOffset, findbytes))
                 bytesRead = fs.Read(byteBuffer, 0, buffersize)
                 totalOffset += buffersize
                 If exitwhile Then Return result
@@ -502,21 +502,21 @@ Public Class Functions
         Return -1
     End Function
 
-    Private Shared Function ProcessChunk(ByVal buffer() As Byte, ByVal totalOffset As Long, ByVal findbytes() As Byte) As Long
+    Private Shared Function ProcessChunk(ByVal buffer() As Byte, ByVal bytesRead As Integer, ByVal totalOffset As Long, ByVal findbytes() As Byte) As Long
 
-        Dim index As Long = FindByte(buffer, findbytes, totalOffset)
+        Dim index As Long = FindByte(buffer, findbytes, bytesRead)
         Return If(index = -1, -1, totalOffset + index)
 
     End Function
 
     ''' <summary>
     ''' Each candidate starts at an occurrence of the first pattern byte found by Array.IndexOf. The
-    ''' loop stops once fewer bytes remain than the pattern length.
+    ''' loop stops once fewer of the bytesRead bytes remain than the pattern length.
     ''' </summary>
     Private Shared Function FindByte(ByVal src As Byte(), ByVal findvalue As Byte(), ByVal bytesRead As Long) As Long
         Dim index As Integer = Array.IndexOf(src, findvalue(0))
 
-        Do While (index <> -1) AndAlso ((src.Length - index) >= findvalue.Length)
+        Do While (index <> -1) AndAlso ((bytesRead - index) >= findvalue.Length)
             Dim matchCounter As Integer = 0
 
             For i As Integer = 0 To findvalue.Length - 1
@@ -697,7 +697,7 @@ Public Class Functions
         firstTimeStartIndex = 0
         lastindexText = RichTextBoxControl.Text.LastIndexOf(stext)
 
-        While firstTimeStartIndex < lastindexText
+        While firstTimeStartIndex <= lastindexText
             RichTextBoxControl.Find(stext, firstTimeStartIndex, richTextbox1TextLength, RichTextBoxFinds.MatchCase)
             RichTextBoxControl.SelectionColor = strColor
             RichTextBoxControl.SelectionFont = New Font(RichTextBoxControl.Font, fontType)

@@ -84,6 +84,8 @@ Public Class PKGDownloader
     End Function
 
     Public Sub GetFileInfo(ByVal _urlPath As String)
+        IsError = False
+        ErrorInfo = String.Empty
         If Not IsPKGURL(_urlPath) Then
             IsError = True
             ErrorInfo = "Please insert a valid PKG URL for download!"
@@ -159,6 +161,7 @@ Public Class PKGDownloader
             ' The original argument is passed on, so the URL check and the request both run again.
             GetPKGImages(_urlPath)
         Else
+            res.Close()
             IsError = True
             ErrorInfo = "This file is not a PKG file!"
             RaiseEvent UpdateText("This file is not a PKG file!")
@@ -190,12 +193,13 @@ Public Class PKGDownloader
         If res.ContentType.ToLower.StartsWith("application/octet-stream") Then
             Dim bmem As New System.IO.MemoryStream
             Dim l As Integer = 0
-            ' Reads 384 passes of 4096 bytes, which is 1,572,864 bytes (1.5 MiB), before parsing.
+            ' Reads until 1,572,864 bytes (1.5 MiB) are buffered or the package ends, before parsing.
             While l < 1024 * 1024 * 1.5 'get less than 2MB
                 Dim buf(4095) As Byte
                 Dim rd As Integer = res.GetResponseStream.Read(buf, 0, 4096)
+                If rd = 0 Then Exit While
                 bmem.Write(buf, 0, rd)
-                l += 4096
+                l += rd
             End While
 
             Dim xc As PKGDecryptorClassMemoryStream = New PKGDecryptorClassMemoryStream
@@ -209,6 +213,7 @@ Public Class PKGDownloader
             bmem.Close()
             res.GetResponseStream.Close()
         Else
+            res.Close()
             IsError = True
             ErrorInfo = "This file is not a PKG file!"
             RaiseEvent UpdateText("This file is not a PKG file!")
@@ -279,6 +284,8 @@ Public Class PKGDownloader
             res.GetResponseStream.Close()
 
             ' The stopwatch starts right before the download, so speed covers the whole transfer.
+            RemoveHandler client.DownloadProgressChanged, AddressOf client_ProgressChanged
+            RemoveHandler client.DownloadFileCompleted, AddressOf client_DownloadCompleted
             AddHandler client.DownloadProgressChanged, AddressOf client_ProgressChanged
             AddHandler client.DownloadFileCompleted, AddressOf client_DownloadCompleted
             sw = Stopwatch.StartNew
@@ -292,6 +299,7 @@ Public Class PKGDownloader
                 Threading.Thread.Sleep(1)
             End While
         Else
+            res.Close()
             IsError = True
             ErrorInfo = "This file is not a PKG file!"
             RaiseEvent UpdateText("This file is not a PKG file!")
@@ -299,14 +307,15 @@ Public Class PKGDownloader
     End Sub
 
     Private Sub client_ProgressChanged(ByVal sender As Object, ByVal e As DownloadProgressChangedEventArgs)
-        ' Speed is bytes per millisecond times 1024. For example, 2,048,000 bytes after 2000 ms
-        ' gives 1024 times 1024 = 1,048,576, shown as "1.00 MB/s".
-        Speed = FormatSize(e.BytesReceived / sw.ElapsedMilliseconds * 1024) & "/s"
+        ' Speed is bytes per millisecond times 1000. For example, 2,097,152 bytes after 2000 ms
+        ' gives 1048.576 times 1000 = 1,048,576, shown as "1.00 MB/s".
+        Speed = FormatSize(e.BytesReceived / sw.ElapsedMilliseconds * 1000) & "/s"
         Recieved = "( " & FormatSize(e.BytesReceived) & " / " & FormatSize(e.TotalBytesToReceive) & " )"
         Percentage = e.ProgressPercentage.ToString() & "%"
         ' Remaining milliseconds are bytes left divided by bytes per millisecond. For example,
-        ' 10,240,000 left at 1024 per ms gives 10,000 ms, shown as "00:00:10".
-        tSpan = TimeSpan.FromMilliseconds((e.TotalBytesToReceive - e.BytesReceived) / (e.BytesReceived / sw.ElapsedMilliseconds))
+        ' 10,240,000 left at 1024 per ms gives 10,000 ms, shown as "00:00:10". Until bytes have
+        ' come, or when the server sends no length, it stays unknown and shows the last value.
+        If e.BytesReceived > 0 AndAlso e.TotalBytesToReceive > 0 Then tSpan = TimeSpan.FromMilliseconds((e.TotalBytesToReceive - e.BytesReceived) / (e.BytesReceived / sw.ElapsedMilliseconds))
         RemainingTime = String.Format("{0:00}:{1:00}:{2:00}", _
                                       tSpan.Hours, _
                                       tSpan.Minutes, _
@@ -315,7 +324,11 @@ Public Class PKGDownloader
     End Sub
 
     Private Sub client_DownloadCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs)
-        If Not e.Cancelled Then
+        If Not e.Cancelled AndAlso e.Error IsNot Nothing Then
+            ErrorInfo = "An error occurred while downloading file!" & vbCrLf & e.Error.Message
+            RaiseEvent UpdateText(ErrorInfo)
+            IsError = True
+        ElseIf Not e.Cancelled Then
             RaiseEvent UpdateText("Download Complete.")
             IsError = False
         Else

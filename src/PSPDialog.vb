@@ -100,6 +100,7 @@ Public Class PSPDialog
     Private Sub ListFolder(ByVal sFolderPath As String)
         Dim oFolder
         Dim subfolder
+        If Not Directory.Exists(sFolderPath) Then Return
         Dim oFSO = CreateObject("Scripting.FileSystemObject")
         oFolder = oFSO.GetFolder(sFolderPath)
         ComboBox_PSPDevice.Items.Add(sFolderPath.Replace(PSNPKGDecryptorExtractor.EnvSep.Chr + PSNPKGDecryptorExtractor.EnvSep.Chr, PSNPKGDecryptorExtractor.EnvSep.Chr))
@@ -114,6 +115,7 @@ Public Class PSPDialog
     Private Sub ListFolderPSOne(ByVal sFolderPath As String)
         Dim oFolder
         Dim subfolder
+        If Not Directory.Exists(sFolderPath) Then Return
         Dim oFSO = CreateObject("Scripting.FileSystemObject")
         oFolder = oFSO.GetFolder(sFolderPath)
         ComboBox_PSOnePath.Items.Add(sFolderPath.Replace(PSNPKGDecryptorExtractor.EnvSep.Chr + PSNPKGDecryptorExtractor.EnvSep.Chr, PSNPKGDecryptorExtractor.EnvSep.Chr))

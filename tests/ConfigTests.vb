@@ -46,4 +46,16 @@ Public Class ConfigTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub OK_NeedsAnExistingDownloadFolder_OnlyWhileOneIsUsed()
+        Using Dialog As New Config
+            Dialog.Show()
+            Dialog.checkBoxDownloadPKGLocation.Checked = True
+            Dialog.textBoxDownloadPKGLocation.Text = Path.Combine(Path.GetTempPath, Path.GetRandomFileName)
+            Assert.False(Dialog.Button_OK.Enabled)
+            Dialog.checkBoxDownloadPKGLocation.Checked = False
+            Assert.True(Dialog.Button_OK.Enabled)
+        End Using
+    End Sub
+
 End Class

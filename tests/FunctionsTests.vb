@@ -14,6 +14,9 @@ Public Class FunctionsTests
             Assert.Equal(6000000L, Functions.ReadAndProcessLargeFile(Large, {7, 7, 8}))
             Assert.Equal(6000000L, Functions.ReadAndProcessLargeFile(Large, {7, 7, 8}, 4194304))
             Assert.Equal(-1L, Functions.ReadAndProcessLargeFile(Large, {7, 8, 9}))
+            ' Past the file's end the buffer holds no bytes of it.
+            File.WriteAllBytes(Large, {1, 0})
+            Assert.Equal(-1L, Functions.ReadAndProcessLargeFile(Large, {0, 0}))
         Finally
             File.Delete(Large)
         End Try

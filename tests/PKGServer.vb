@@ -11,6 +11,10 @@ Public Class PKGServer
     Private ReadOnly Listener As New HttpListener
     Private ReadOnly Files As New Dictionary(Of String, KeyValuePair(Of String, Byte()))
     Public ReadOnly URL As String
+    ''' <summary>
+    ''' When set, files go out in pieces of this many bytes, one a millisecond, as from a slow link.
+    ''' </summary>
+    Public Piece As Integer = 0
 
     Public Sub New()
         Dim Port As New Sockets.TcpListener(IPAddress.Loopback, 0)
@@ -39,7 +43,12 @@ Public Class PKGServer
                 Dim Served = Files(Context.Request.Url.AbsolutePath.TrimStart("/"c))
                 Context.Response.ContentType = Served.Key
                 Context.Response.ContentLength64 = Served.Value.Length
-                Context.Response.OutputStream.Write(Served.Value, 0, Served.Value.Length)
+                Dim Size As Integer = If(Piece > 0, Piece, Served.Value.Length)
+                For Offset As Integer = 0 To Served.Value.Length - 1 Step Size
+                    Context.Response.OutputStream.Write(Served.Value, Offset, Math.Min(Size, Served.Value.Length - Offset))
+                    Context.Response.OutputStream.Flush()
+                    If Piece > 0 Then Threading.Thread.Sleep(1)
+                Next
                 Context.Response.Close()
             Catch
                 ' The client may stop reading after the header.
@@ -101,12 +110,12 @@ Public Class PKGServer
 
     ''' <summary>
     ''' A PKG of type 1 (PS3) or 2 (PSP/PSX) holding PARAM.SFO and ICON0.PNG, encrypted as retail
-    ''' (AES-128 CTR) or debug (SHA-1 key stream).
+    ''' (AES-128 CTR) or debug (SHA-1 key stream), with Padding zero bytes after each.
     ''' </summary>
-    Public Shared Function MakePKG(ByVal Type As Integer, ByVal Retail As Boolean, ByVal ContentID As String, ByVal Title As String) As Byte()
+    Public Shared Function MakePKG(ByVal Type As Integer, ByVal Retail As Boolean, ByVal ContentID As String, ByVal Title As String, Optional ByVal Padding As Integer = 0) As Byte()
         Dim Items() As String = {"PARAM.SFO", "ICON0.PNG"}
         Dim Contents()() As Byte = {MakeSFO(Title, ContentID.Substring(7, 9)), MakePNG()}
-        Dim Data(2 * 32 + 32 + Contents(0).Length + Contents(1).Length - 1) As Byte
+        Dim Data(2 * 32 + 32 + Contents(0).Length + Contents(1).Length + 2 * Padding - 1) As Byte
         Dim Offset As Integer = 64
         For i As Integer = 0 To 1
             PutBE(Data, i * 32, Offset, 4)
@@ -118,7 +127,7 @@ Public Class PKGServer
             PutBE(Data, i * 32 + 8, Offset, 8)
             PutBE(Data, i * 32 + 16, Contents(i).Length, 8)
             Contents(i).CopyTo(Data, Offset)
-            Offset += Contents(i).Length
+            Offset += Contents(i).Length + Padding
         Next
 
         Dim PKG(&H100 + Data.Length - 1) As Byte

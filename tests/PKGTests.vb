@@ -46,6 +46,15 @@ Public Class PKGTests
     End Sub
 
     <Fact>
+    Public Sub GetFileInfo_FromASlowServer_ReadsTheImagesPastTheFirstReads()
+        Server.Piece = 256
+        Dim URL As String = Server.Add("slow.pkg", "application/octet-stream", PKGServer.MakePKG(1, True, "UP0001-NPUB30001_00-0000000000000001", "Game", 100000))
+        Dim Downloader As New PKGDownloader
+        Downloader.GetFileInfo(URL)
+        Assert.Equal(3, Downloader.GetImage(PKGDownloader.Images.ICON0).Height)
+    End Sub
+
+    <Fact>
     Public Sub DownloadFile_SavesTheSameBytes_AndRaisesFinished()
         Dim PKG() As Byte = PKGServer.MakePKG(2, True, "UP9000-NPUG80001_00-0000000000000000", "Game")
         Dim URL As String = Server.Add("save.pkg", "application/octet-stream", PKG)
@@ -60,6 +69,13 @@ Public Class PKGTests
             Assert.True(Finished.WaitOne(10000))
             Assert.False(Downloader.IsError)
             Assert.Equal(PKG, File.ReadAllBytes(SavePath))
+
+            Finished.Reset()
+            Downloader = New PKGDownloader
+            Downloader.DownloadFile(URL, Path.Combine(Path.GetTempPath, Path.GetRandomFileName, "save.pkg"))
+            Assert.True(Finished.WaitOne(10000))
+            Assert.True(Downloader.IsError)
+            Assert.StartsWith("An error occurred while downloading file!", Downloader.ErrorInfo)
         Finally
             RemoveHandler PKGDownloader.Finished, OnFinished
             File.Delete(SavePath)
@@ -67,16 +83,26 @@ Public Class PKGTests
     End Sub
 
     <Fact>
-    Public Sub GetFileInfo_WrongURLs_GiveTheirMessages()
+    Public Sub WrongURLs_GiveTheirMessages_HoldNoConnection_AndARightOneClearsTheError()
+        Dim Page As String = Server.Add("page.html", "text/html", Text.Encoding.ASCII.GetBytes("<html></html>"))
         Dim Downloader As New PKGDownloader
-        Downloader.GetFileInfo(Server.Add("page.html", "text/html", Text.Encoding.ASCII.GetBytes("<html></html>")))
-        Assert.True(Downloader.IsError)
-        Assert.Equal("This file is not a PKG file!", Downloader.ErrorInfo)
+        ' One host gets two connections at a time, so a response left open soon blocks the next.
+        Assert.True(Threading.Tasks.Task.Run(
+            Sub()
+                For i As Integer = 1 To 3
+                    Downloader.GetFileInfo(Page)
+                    Assert.Equal("This file is not a PKG file!", Downloader.ErrorInfo)
+                    Downloader.DownloadFile(Page, Path.Combine(Path.GetTempPath, "page.pkg"))
+                    Assert.Equal("This file is not a PKG file!", Downloader.ErrorInfo)
+                Next
+            End Sub).Wait(10000))
 
-        Downloader = New PKGDownloader
         Downloader.GetFileInfo("notaurl")
         Assert.True(Downloader.IsError)
         Assert.Equal("Please insert a valid PKG URL for download!", Downloader.ErrorInfo)
+
+        Downloader.GetFileInfo(Server.Add("right.pkg", "application/octet-stream", PKGServer.MakePKG(1, True, "UP0001-NPUB30001_00-0000000000000001", "Game")))
+        Assert.False(Downloader.IsError)
     End Sub
 
 End Class

@@ -62,6 +62,15 @@ Public Class PSPTests
     End Sub
 
     <Fact>
+    Public Sub Rescan_APSPWithoutAnISOFolder_ListsItsGames()
+        Directory.Delete("P:/ISO", True)
+        Environment.SetEnvironmentVariable("PSP_DRIVE", "P:")
+        Using Dialog As New PSPDialog
+            Assert.Equal({"P:/PSP/GAME", "P:/PSP/GAME/SLUS00001"}, Rescan(Dialog))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub GetFolderSize_CountsTheFilesInSubfolders()
         File.WriteAllBytes("P:/PSP/GAME/SLUS00001/EBOOT.PBP", New Byte(999) {})
         File.WriteAllBytes("P:/PSP/GAME/NPUZ00001/EBOOT.PBP", New Byte(23) {})

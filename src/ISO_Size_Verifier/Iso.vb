@@ -39,7 +39,9 @@ Friend Class Iso
         For count As Integer = 0 To bytes.Length - 1
 
             stream.Seek(bytes(count), SeekOrigin.Begin)
-            bytesRead(count) = stream.ReadByte
+            ' Past the end ReadByte gives -1, kept as FF, so a file too short for its header
+            ' counts as an under dump.
+            bytesRead(count) = stream.ReadByte And &HFF
 
         Next
 

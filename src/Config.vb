@@ -7,8 +7,8 @@ Public Class Config
         Try
             ' Copies the choices onto the main form first, so the file gets the new values. If
             ' writing fails, the main form still keeps them.
-            PSNPKGDecryptorExtractor.AlwaysAksToVerify = checkBoxAlwaysAskVerify.Checked
-            PSNPKGDecryptorExtractor.AlwaysAksToRename = checkBoxAlwaysAskCharactersLimit.Checked
+            PSNPKGDecryptorExtractor.AlwaysAskToVerify = checkBoxAlwaysAskVerify.Checked
+            PSNPKGDecryptorExtractor.AlwaysAskToRename = checkBoxAlwaysAskCharactersLimit.Checked
             PSNPKGDecryptorExtractor.NameExceed = CInt(NumericUpDownChrs.Value)
             PSNPKGDecryptorExtractor.UseDLLocation = checkBoxDownloadPKGLocation.Checked
             PSNPKGDecryptorExtractor.DLLocation = textBoxDownloadPKGLocation.Text
@@ -20,8 +20,8 @@ Public Class Config
              PSNPKGDecryptorExtractor.ComboBox_PKGType.SelectedIndex & vbNewLine & _
              PSNPKGDecryptorExtractor.CheckBox_Retail.Checked & vbNewLine & _
              PSNPKGDecryptorExtractor.CheckBox_CheckForUpdates.Checked & vbNewLine & _
-             PSNPKGDecryptorExtractor.AlwaysAksToVerify & vbNewLine & _
-             PSNPKGDecryptorExtractor.AlwaysAksToRename & vbNewLine & _
+             PSNPKGDecryptorExtractor.AlwaysAskToVerify & vbNewLine & _
+             PSNPKGDecryptorExtractor.AlwaysAskToRename & vbNewLine & _
              PSNPKGDecryptorExtractor.NameExceed & vbNewLine & _
              PSNPKGDecryptorExtractor.UseDLLocation & vbNewLine & _
              PSNPKGDecryptorExtractor.DLLocation & vbNewLine & _

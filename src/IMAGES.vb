@@ -113,9 +113,9 @@ Public Class IMAGES
         Me.Close()
     End Sub
 
-    Private Sub SetText2Clipboard(ByVal LableCtr As Label, ByVal Txt As String)
-        If Not LableCtr.Text.Trim = "" Then
-            My.Computer.Clipboard.SetText(LableCtr.Text.Replace(Txt, ""))
+    Private Sub SetText2Clipboard(ByVal LabelCtr As Label, ByVal Txt As String)
+        If Not LabelCtr.Text.Trim = "" Then
+            My.Computer.Clipboard.SetText(LabelCtr.Text.Replace(Txt, ""))
         End If
     End Sub
 

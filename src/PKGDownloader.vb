@@ -16,7 +16,7 @@ Public Class PKGDownloader
     Private sw As Stopwatch
     Private Speed, _
             Percentage, _
-            Recieved, _
+            Received, _
             RemainingTime As String
     Private tSpan As TimeSpan
     ''' <summary>
@@ -310,7 +310,7 @@ Public Class PKGDownloader
         ' Speed is bytes per millisecond times 1000. For example, 2,097,152 bytes after 2000 ms
         ' gives 1048.576 times 1000 = 1,048,576, shown as "1.00 MB/s".
         Speed = FormatSize(e.BytesReceived / sw.ElapsedMilliseconds * 1000) & "/s"
-        Recieved = "( " & FormatSize(e.BytesReceived) & " / " & FormatSize(e.TotalBytesToReceive) & " )"
+        Received = "( " & FormatSize(e.BytesReceived) & " / " & FormatSize(e.TotalBytesToReceive) & " )"
         Percentage = e.ProgressPercentage.ToString() & "%"
         ' Remaining milliseconds are bytes left divided by bytes per millisecond. For example,
         ' 10,240,000 left at 1024 per ms gives 10,000 ms, shown as "00:00:10". Until bytes have
@@ -320,7 +320,7 @@ Public Class PKGDownloader
                                       tSpan.Hours, _
                                       tSpan.Minutes, _
                                       tSpan.Seconds)
-        RaiseEvent UpdateText(Speed & " ~ " & Recieved & " ~ " & Percentage & " ~ " & RemainingTime)
+        RaiseEvent UpdateText(Speed & " ~ " & Received & " ~ " & Percentage & " ~ " & RemainingTime)
     End Sub
 
     Private Sub client_DownloadCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs)
@@ -410,9 +410,9 @@ Public Class PKGDownloader
     End Sub
 
     Private Function BytesToHex(ByVal bytes_Input() As Byte, _
-                                Optional ByVal seperate_hex As Boolean = True) As String
+                                Optional ByVal separate_hex As Boolean = True) As String
         Dim str_sep As String = ""
-        If seperate_hex Then str_sep = " "
+        If separate_hex Then str_sep = " "
         Dim hex_String As New Text.StringBuilder(bytes_Input.Length * 2)
         For Each hex_Value As Byte In bytes_Input
             ' Hex gives no leading zero, so single digits are padded; 1 becomes "01".

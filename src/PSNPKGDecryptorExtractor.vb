@@ -9,8 +9,8 @@ Public Class PSNPKGDecryptorExtractor
     End Structure
 
     ' Config's choices; Config's OK sets them and writes them to the .ini file.
-    Public AlwaysAksToVerify As Boolean = False
-    Public AlwaysAksToRename As Boolean = False
+    Public AlwaysAskToVerify As Boolean = False
+    Public AlwaysAskToRename As Boolean = False
     Public NameExceed As Integer = 55
     Public UseDLLocation As Boolean = False
     Public DLLocation As String = ""
@@ -48,16 +48,16 @@ Public Class PSNPKGDecryptorExtractor
             ComboBox_PKGType.SelectedIndex = CInt(Lines(1))
             CheckBox_Retail.Checked = CBool(Lines(2))
             CheckBox_CheckForUpdates.Checked = CBool(Lines(3))
-            AlwaysAksToVerify = CBool(Lines(4))
-            AlwaysAksToRename = CBool(Lines(5))
+            AlwaysAskToVerify = CBool(Lines(4))
+            AlwaysAskToRename = CBool(Lines(5))
             NameExceed = CInt(Lines(6))
             UseDLLocation = CBool(Lines(7))
             DLLocation = Lines(8)
             DeletePKGFilesAfterDec = CBool(Lines(9))
 
             ' Config then opens showing what was saved.
-            Config.checkBoxAlwaysAskVerify.Checked = AlwaysAksToVerify
-            Config.checkBoxAlwaysAskCharactersLimit.Checked = AlwaysAksToRename
+            Config.checkBoxAlwaysAskVerify.Checked = AlwaysAskToVerify
+            Config.checkBoxAlwaysAskCharactersLimit.Checked = AlwaysAskToRename
             Config.NumericUpDownChrs.Value = NameExceed
             Config.checkBoxDownloadPKGLocation.Checked = UseDLLocation
             Config.textBoxDownloadPKGLocation.Text = DLLocation
@@ -252,7 +252,7 @@ Public Class PSNPKGDecryptorExtractor
         AddResult(If(DDownloader.IsError, DDownloader.ErrorInfo, "Download Complete."))
 
         Dim FileName As String = IO.Path.GetFileName(DownloadPath)
-        If Not DDownloader.IsError AndAlso AlwaysAksToRename AndAlso FileName.Length > NameExceed Then
+        If Not DDownloader.IsError AndAlso AlwaysAskToRename AndAlso FileName.Length > NameExceed Then
             If MsgBox("Rename " & FileName & " to its Content-ID?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Rename") = MsgBoxResult.Yes Then
                 My.Computer.FileSystem.RenameFile(DownloadPath, DDownloader.ContentID & ".pkg")
                 AddResult("Renamed to " & DDownloader.ContentID & ".pkg")

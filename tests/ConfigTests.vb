@@ -31,7 +31,7 @@ Public Class ConfigTests
                 Assert.Equal(1, Main.ComboBox_PKGType.SelectedIndex)
                 Assert.False(Main.CheckBox_Retail.Checked)
                 Assert.True(Main.CheckBox_CheckForUpdates.Checked)
-                Assert.True(Main.AlwaysAksToVerify And Main.AlwaysAksToRename And Main.UseDLLocation And Main.DeletePKGFilesAfterDec)
+                Assert.True(Main.AlwaysAskToVerify And Main.AlwaysAskToRename And Main.UseDLLocation And Main.DeletePKGFilesAfterDec)
                 Assert.Equal(77, Main.NameExceed)
                 Assert.Equal(Folder, Main.DLLocation)
             End Using

@@ -61,8 +61,8 @@ Public Class FixBadISO
                     ' Equals the sum of every loop count in this block (3450 + 26624 + 119 + 456 +
                     ' 47709 = 78358), so the last iteration shows 100%. Update it whenever a loop
                     ' count changes.
-                    Dim ISOSizeMONS As Int64 = 78358
-                    Dim Percentage As String = Format(PosToRead / ISOSizeMONS, "#0%")
+                    Dim TotalSteps As Int64 = 78358
+                    Dim Percentage As String = Format(PosToRead / TotalSteps, "#0%")
                     Dim i As Int64 = 0
 
                     For Pos As Int32 = 1 To 3450 ''# Dump the good data
@@ -73,7 +73,7 @@ Public Class FixBadISO
                         w.Write(r.ReadBytes(&H4000))
                         PosToRead += &H8000
                         i += 1
-                        Percentage = Format(i / ISOSizeMONS, "#0%")
+                        Percentage = Format(i / TotalSteps, "#0%")
                         ' Handlers run synchronously on this thread for every block, tens of
                         ' thousands of times per file, so a slow handler slows the whole copy.
                         RaiseEvent ReportProgressFixISO("Dumping", Percentage)
@@ -84,7 +84,7 @@ Public Class FixBadISO
                         ' 26,624 passes add 54,525,952 bytes.
                         w.Write(New Byte(&H800 - 1) {})
                         i += 1
-                        Percentage = Format(i / ISOSizeMONS, "#0%")
+                        Percentage = Format(i / TotalSteps, "#0%")
                         RaiseEvent ReportProgressFixISO("Dumping", Percentage)
                     Next
 
@@ -95,14 +95,14 @@ Public Class FixBadISO
                         w.Write(r.ReadBytes(&H4000))
                         PosToRead += &H8000
                         i += 1
-                        Percentage = Format(i / ISOSizeMONS, "#0%")
+                        Percentage = Format(i / TotalSteps, "#0%")
                         RaiseEvent ReportProgressFixISO("Dumping", Percentage)
                     Next
 
                     For Pos As Int32 = 1 To &H1C8 ''# Write missing zeros data
                         w.Write(New Byte(&H800 - 1) {})
                         i += 1
-                        Percentage = Format(i / ISOSizeMONS, "#0%")
+                        Percentage = Format(i / TotalSteps, "#0%")
                         RaiseEvent ReportProgressFixISO("Dumping", Percentage)
                     Next
 
@@ -113,7 +113,7 @@ Public Class FixBadISO
                         w.Write(r.ReadBytes(&H4000))
                         PosToRead += &H8000
                         i += 1
-                        Percentage = Format(i / ISOSizeMONS, "#0%")
+                        Percentage = Format(i / TotalSteps, "#0%")
                         RaiseEvent ReportProgressFixISO("Dumping", Percentage)
                     Next
 
@@ -159,8 +159,8 @@ Public Class FixBadISO
                     Dim PosToRead As UInt32 = 0
                     ' Equals 1699 + 11320 + 84904 = 97923, the total iterations of the loops
                     ' below.
-                    Dim ISOSizeMONS As Int64 = 97923
-                    Dim Percentage As String = Format(PosToRead / ISOSizeMONS, "#0%")
+                    Dim TotalSteps As Int64 = 97923
+                    Dim Percentage As String = Format(PosToRead / TotalSteps, "#0%")
                     Dim i As Int64 = 0
 
                     For Pos As Int32 = 1 To 1699 ''# Dump the good data
@@ -168,14 +168,14 @@ Public Class FixBadISO
                         w.Write(r.ReadBytes(&H4000))
                         PosToRead += &H8000
                         i += 1
-                        Percentage = Format(i / ISOSizeMONS, "#0%")
+                        Percentage = Format(i / TotalSteps, "#0%")
                         RaiseEvent ReportProgressFixISO("Dumping", Percentage)
                     Next
 
                     For Pos As Int32 = 1 To &H2C38 ''# Write missing zeros data
                         w.Write(New Byte(&H800 - 1) {})
                         i += 1
-                        Percentage = Format(i / ISOSizeMONS, "#0%")
+                        Percentage = Format(i / TotalSteps, "#0%")
                         RaiseEvent ReportProgressFixISO("Dumping", Percentage)
                     Next
 
@@ -188,7 +188,7 @@ Public Class FixBadISO
                         w.Write(r.ReadBytes(&H4000))
                         PosToRead += &H8000
                         i += 1
-                        Percentage = Format(i / ISOSizeMONS, "#0%")
+                        Percentage = Format(i / TotalSteps, "#0%")
                         RaiseEvent ReportProgressFixISO("Dumping", Percentage)
                     Next
 
@@ -234,8 +234,8 @@ Public Class FixBadISO
                     Dim PosToRead As UInt32 = 0
                     ' Equals 1536 + 10240 + 177 + 984 + 89355 = 102292, the total iterations of
                     ' the loops below.
-                    Dim ISOSizeMONS As Int64 = 102292
-                    Dim Percentage As String = Format(PosToRead / ISOSizeMONS, "#0%")
+                    Dim TotalSteps As Int64 = 102292
+                    Dim Percentage As String = Format(PosToRead / TotalSteps, "#0%")
                     Dim i As Int64 = 0
 
                     For Pos As Int32 = 1 To 1536 ''# Dump the good data
@@ -243,14 +243,14 @@ Public Class FixBadISO
                         w.Write(r.ReadBytes(&H4000))
                         PosToRead += &H8000
                         i += 1
-                        Percentage = Format(i / ISOSizeMONS, "#0%")
+                        Percentage = Format(i / TotalSteps, "#0%")
                         RaiseEvent ReportProgressFixISO("Dumping", Percentage)
                     Next
 
                     For Pos As Int32 = 1 To &H2800 ''# Write missing zeros data
                         w.Write(New Byte(&H800 - 1) {})
                         i += 1
-                        Percentage = Format(i / ISOSizeMONS, "#0%")
+                        Percentage = Format(i / TotalSteps, "#0%")
                         RaiseEvent ReportProgressFixISO("Dumping", Percentage)
                     Next
 
@@ -261,14 +261,14 @@ Public Class FixBadISO
                         w.Write(r.ReadBytes(&H4000))
                         PosToRead += &H8000
                         i += 1
-                        Percentage = Format(i / ISOSizeMONS, "#0%")
+                        Percentage = Format(i / TotalSteps, "#0%")
                         RaiseEvent ReportProgressFixISO("Dumping", Percentage)
                     Next
 
                     For Pos As Int32 = 1 To &H3D8 ''# Write missing zeros data
                         w.Write(New Byte(&H800 - 1) {})
                         i += 1
-                        Percentage = Format(i / ISOSizeMONS, "#0%")
+                        Percentage = Format(i / TotalSteps, "#0%")
                         RaiseEvent ReportProgressFixISO("Dumping", Percentage)
                     Next
 
@@ -280,7 +280,7 @@ Public Class FixBadISO
                         w.Write(r.ReadBytes(&H4000))
                         PosToRead += &H8000
                         i += 1
-                        Percentage = Format(i / ISOSizeMONS, "#0%")
+                        Percentage = Format(i / TotalSteps, "#0%")
                         RaiseEvent ReportProgressFixISO("Dumping", Percentage)
                     Next
 
@@ -326,8 +326,8 @@ Public Class FixBadISO
                     Dim PosToRead As UInt32 = 0
                     ' Equals 1544 + 15360 + 265 + 1004 + 54025 = 72198, the total iterations of
                     ' the loops below.
-                    Dim ISOSizeMONS As Int64 = 72198
-                    Dim Percentage As String = Format(PosToRead / ISOSizeMONS, "#0%")
+                    Dim TotalSteps As Int64 = 72198
+                    Dim Percentage As String = Format(PosToRead / TotalSteps, "#0%")
                     Dim i As Int64 = 0
 
                     For Pos As Int32 = 1 To 1544 ''# Dump the good data
@@ -337,14 +337,14 @@ Public Class FixBadISO
                         w.Write(r.ReadBytes(&H2000))
                         PosToRead += &H8000
                         i += 1
-                        Percentage = Format(i / ISOSizeMONS, "#0%")
+                        Percentage = Format(i / TotalSteps, "#0%")
                         RaiseEvent ReportProgressFixISO("Dumping", Percentage)
                     Next
 
                     For Pos As Int32 = 1 To &H3C00 ''# Write missing zeros data
                         w.Write(New Byte(&H800 - 1) {})
                         i += 1
-                        Percentage = Format(i / ISOSizeMONS, "#0%")
+                        Percentage = Format(i / TotalSteps, "#0%")
                         RaiseEvent ReportProgressFixISO("Dumping", Percentage)
                     Next
 
@@ -355,14 +355,14 @@ Public Class FixBadISO
                         w.Write(r.ReadBytes(&H2000))
                         PosToRead += &H8000
                         i += 1
-                        Percentage = Format(i / ISOSizeMONS, "#0%")
+                        Percentage = Format(i / TotalSteps, "#0%")
                         RaiseEvent ReportProgressFixISO("Dumping", Percentage)
                     Next
 
                     For Pos As Int32 = 1 To &H3EC ''# Write missing zeros data
                         w.Write(New Byte(&H800 - 1) {})
                         i += 1
-                        Percentage = Format(i / ISOSizeMONS, "#0%")
+                        Percentage = Format(i / TotalSteps, "#0%")
                         RaiseEvent ReportProgressFixISO("Dumping", Percentage)
                     Next
 
@@ -375,7 +375,7 @@ Public Class FixBadISO
                         w.Write(r.ReadBytes(&H2000))
                         PosToRead += &H8000
                         i += 1
-                        Percentage = Format(i / ISOSizeMONS, "#0%")
+                        Percentage = Format(i / TotalSteps, "#0%")
                         RaiseEvent ReportProgressFixISO("Dumping", Percentage)
                     Next
 

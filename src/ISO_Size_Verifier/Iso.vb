@@ -7,7 +7,7 @@ Namespace ISO_Size_Verifier
 ''' </summary>
 Friend Class Iso
 
-    Private bytes As Integer() = {32853, 32854, 32855}
+    Private offsets As Integer() = {32853, 32854, 32855}
     Public Shared SupportedExtensions As List(Of String) = New List(Of String)(New String() {"iso"})
     Private bytesRead As Integer() = {0, 0, 0}
     Private m_filesize As Long
@@ -36,9 +36,9 @@ Friend Class Iso
     End Sub
     Private Sub ReadFile(stream As Stream)
 
-        For count As Integer = 0 To bytes.Length - 1
+        For count As Integer = 0 To offsets.Length - 1
 
-            stream.Seek(bytes(count), SeekOrigin.Begin)
+            stream.Seek(offsets(count), SeekOrigin.Begin)
             ' Past the end ReadByte gives -1, kept as FF, so a file too short for its header
             ' counts as an under dump.
             bytesRead(count) = stream.ReadByte And &HFF

@@ -1,6 +1,6 @@
 Public Class IMAGES
 
-    Private Sub ICON0_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub IMAGES_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         ' Any error in this handler is skipped and the next statement runs, so a missing image or
         ' ID never stops the popup from opening.
         On Error Resume Next
@@ -66,7 +66,7 @@ Public Class IMAGES
     ''' A click on a child control does not reach the form, so every control has its own handler
     ''' that closes the popup.
     ''' </summary>
-    Private Sub ICON0_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Click
+    Private Sub IMAGES_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Click
         Me.Close()
     End Sub
 

@@ -202,13 +202,13 @@ Public Class PKGDownloader
                 l += rd
             End While
 
-            Dim xc As PKGDecryptorClassMemoryStream = New PKGDecryptorClassMemoryStream
-            xc.DoProcess_Bytes(bmem.ToArray, 1024 * 1024)
-            SFO = xc.GetSFO
-            ICON0 = xc.GetImage(PKGDecryptorClassMemoryStream.Images.ICON0)
-            PIC0 = xc.GetImage(PKGDecryptorClassMemoryStream.Images.PIC0)
-            PIC1 = xc.GetImage(PKGDecryptorClassMemoryStream.Images.PIC1)
-            PIC2 = xc.GetImage(PKGDecryptorClassMemoryStream.Images.PIC2)
+            Dim decryptor As PKGDecryptorClassMemoryStream = New PKGDecryptorClassMemoryStream
+            decryptor.DoProcess_Bytes(bmem.ToArray, 1024 * 1024)
+            SFO = decryptor.GetSFO
+            ICON0 = decryptor.GetImage(PKGDecryptorClassMemoryStream.Images.ICON0)
+            PIC0 = decryptor.GetImage(PKGDecryptorClassMemoryStream.Images.PIC0)
+            PIC1 = decryptor.GetImage(PKGDecryptorClassMemoryStream.Images.PIC1)
+            PIC2 = decryptor.GetImage(PKGDecryptorClassMemoryStream.Images.PIC2)
 
             bmem.Close()
             res.GetResponseStream.Close()

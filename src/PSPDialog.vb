@@ -49,21 +49,21 @@ Public Class PSPDialog
             ComboBox_BufferSize.SelectedIndex = 0
         End If
     End Sub
-    Public Shared Function getSection1(ByVal scope As ManagementScope) As String(,)
+    Public Shared Function GetLocalDisks(ByVal scope As ManagementScope) As String(,)
         Dim row As Integer
         Dim query As ObjectQuery = New ObjectQuery("SELECT * FROM Win32_LogicalDisk WHERE DriveType=3")
         Dim searcher As ManagementObjectSearcher = New ManagementObjectSearcher(scope, query)
         Dim queryCollection As ManagementObjectCollection = searcher.Get()
-        Dim ssNA As String = ""
+        Dim volumeName As String = ""
         Dim resultsArray(queryCollection.Count - 1, 6) As String
         row = 0
         Dim total, used, free As Decimal
         Dim percentageFree As Integer
         For Each mo As ManagementObject In queryCollection
             If String.IsNullOrEmpty(Convert.ToString(mo("VolumeName"))) Then
-                ssNA = "Local Disk"
+                volumeName = "Local Disk"
             Else
-                ssNA = Convert.ToString(mo("VolumeName"))
+                volumeName = Convert.ToString(mo("VolumeName"))
             End If
             Dim serverNameString As String = Convert.ToString(mo("SystemName"))
             Dim deviceNameString As String = Convert.ToString(mo("Name"))
@@ -73,7 +73,7 @@ Public Class PSPDialog
             percentageFree = Convert.ToInt32((free / total) * 100)
             resultsArray(row, 0) = serverNameString
             resultsArray(row, 1) = deviceNameString
-            resultsArray(row, 2) = ssNA
+            resultsArray(row, 2) = volumeName
             resultsArray(row, 3) = Convert.ToString(total)
             resultsArray(row, 4) = Convert.ToString(used)
             resultsArray(row, 5) = Convert.ToString(free)
@@ -178,7 +178,7 @@ Public Class PSPDialog
                         Next MObjPartition
                     End If
                 Next
-            Catch arghhh As ManagementException
+            Catch ex As ManagementException
             End Try
 
         End If

@@ -64,8 +64,7 @@ Public Class Functions
         imageTobyteArray = Nothing
         Try
             Dim ms As MemoryStream = New MemoryStream()
-            Dim imgTpye As System.Drawing.Imaging.ImageFormat = srcImage.RawFormat
-            srcImage.Save(ms, imgTpye)
+            srcImage.Save(ms, srcImage.RawFormat)
             imageTobyteArray = ms.ToArray()
         Catch ex As Exception
             imageTobyteArray = Nothing
@@ -188,10 +187,8 @@ Public Class Functions
         Dim enc As New UnicodeEncoding()
         Dim hexBuilder As New StringBuilder()
 
-        Dim chararr As Byte = Nothing
-
-        For Each chararr In enc.GetBytes(str)
-            hexBuilder.Append(Hex(chararr))
+        For Each b As Byte In enc.GetBytes(str)
+            hexBuilder.Append(Hex(b))
         Next
 
         Return hexBuilder.ToString()
@@ -550,13 +547,11 @@ Public Class Functions
         Try
 
 
-            Dim dataToCopyUpLng64 As Long = fileLength
-
             Dim dataToCopyUp() As Byte = Nothing
 
             Using fs As New FileStream(fileName, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
                 'make room for the data to read
-                ReDim dataToCopyUp(dataToCopyUpLng64 - 1)
+                ReDim dataToCopyUp(fileLength - 1)
 
                 'read in the data from the start of the file
                 fs.Read(dataToCopyUp, 0, dataToCopyUp.Length)
@@ -690,19 +685,17 @@ Public Class Functions
 
     Public Shared Sub SetTextColorInRichTextBox(ByVal str As String, ByVal strColor As Color, ByVal RichTextBoxControl As RichTextBox, Optional ByVal fontType As FontStyle = FontStyle.Bold)
 
-        Dim stext As String = str
         Dim richTextbox1TextLength As Integer = RichTextBoxControl.TextLength
         Dim firstTimeStartIndex As Integer = 0
         Dim lastindexText As Integer = 0
-        firstTimeStartIndex = 0
-        lastindexText = RichTextBoxControl.Text.LastIndexOf(stext)
+        lastindexText = RichTextBoxControl.Text.LastIndexOf(str)
 
         While firstTimeStartIndex <= lastindexText
-            RichTextBoxControl.Find(stext, firstTimeStartIndex, richTextbox1TextLength, RichTextBoxFinds.MatchCase)
+            RichTextBoxControl.Find(str, firstTimeStartIndex, richTextbox1TextLength, RichTextBoxFinds.MatchCase)
             RichTextBoxControl.SelectionColor = strColor
             RichTextBoxControl.SelectionFont = New Font(RichTextBoxControl.Font, fontType)
             ' Moves one past the found index so the next Find starts after the current occurrence.
-            firstTimeStartIndex = (RichTextBoxControl.Text.IndexOf(stext, firstTimeStartIndex) + 1)
+            firstTimeStartIndex = (RichTextBoxControl.Text.IndexOf(str, firstTimeStartIndex) + 1)
         End While
         RichTextBoxControl.SelectionLength = 0
     End Sub

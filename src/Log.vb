@@ -30,7 +30,7 @@ Public Class Log
         On Error Resume Next
         If keyData = Keys.F1 Then
             Config.ShowDialog()
-        ElseIf keyData = CType((Keys.Control Or Keys.A), Keys) Then
+        ElseIf keyData = (Keys.Control Or Keys.A) Then
             Dim i As Integer
             For i = 0 To ListView1.Items.Count - 1
                 ListView1.Items(i).Selected = True
@@ -54,7 +54,6 @@ Public Class Log
         If Enabled = True Then
             Try
                 Dim i As Integer
-                Dim text As String = ""
                 For i = 0 To ListView1.Items.Count - 1
                     Dim cur As String = ListView1.Items(i).Text.ToLower
                     ' Empty lines keep whatever colour they already had.
@@ -102,7 +101,6 @@ Public Class Log
                         End If
                     End If
 
-                    text = cur
                     Application.DoEvents()
                 Next
             Catch ex As Exception

@@ -50,7 +50,7 @@ Public Class PKGDownloader
     Private Function IsPKGURL(ByVal url As String) As Boolean
         ' Only ":" and "/" escapes are decoded, so list prefixes and the scheme test see plain
         ' separators.
-        url = url.Replace("%3A", ":").ToString.Replace("%2F", "/")
+        url = url.Replace("%3A", ":").Replace("%2F", "/")
         Dim plainURL As String
         Dim url_list_path As String = My.Application.Info.DirectoryPath & PSNPKGDecryptorExtractor.EnvSep.Chr & "url-blacklist.txt"
         If System.IO.File.Exists(url_list_path) Then

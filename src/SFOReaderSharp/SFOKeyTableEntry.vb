@@ -3,7 +3,7 @@ Imports System.Text
 
 Namespace SFOReaderSharp
 Friend Class SFOKeyTableEntry
-    Public Shared DELIMITER_BYTE As Byte = CByte(0)
+    Public Shared DELIMITER_BYTE As Byte = 0
     Private keyTableLength As Integer = 0
 
     ''' <summary>
@@ -16,7 +16,7 @@ Friend Class SFOKeyTableEntry
         If fIn.Read(lastByte, 0, 1) = 0 Then Return cs.ToString
         keyTableLength += 1
         Do While (lastByte(0) <> DELIMITER_BYTE)
-            cs.Append(ChrW(CInt(lastByte(0))))
+            cs.Append(ChrW(lastByte(0)))
             If fIn.Read(lastByte, 0, 1) = 0 Then Exit Do
             keyTableLength += 1
         Loop

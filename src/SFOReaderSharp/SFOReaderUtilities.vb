@@ -24,7 +24,7 @@ Friend NotInheritable Class SFOReaderUtilities
         Dim j As Integer = b.Length - 1
         Dim i As Integer = 0
         Do While j >= 0
-            rev(i) = CByte(b((j)))
+            rev(i) = b(j)
             j -= 1
             i += 1
         Loop
